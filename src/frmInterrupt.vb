@@ -35,6 +35,11 @@ Friend Class frmInterrupt
         Environment.Exit(0)
 	End Sub
 	
+	Private Sub Form_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        mWinState.GetWindowPos(Me)
+        mWinState.GetWindowSize(Me)
+	End Sub
+	
 	Private Sub Form_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
         mWinState.SaveWindowState(Me)
 	End Sub
