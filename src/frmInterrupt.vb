@@ -51,10 +51,7 @@ Friend Class frmInterrupt
     ''' </summary>
     Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
         Try
-            Dim arreglo As Byte
-
-            arreglo = &HFF
-            Call io.WRITE_IO_BYTE(&H6F, arreglo)
+            Call io.WRITE_IO_BYTE(&H6F, &HFF)
         Catch
             Debug.WriteLine("err1")
         End Try
