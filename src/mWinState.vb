@@ -44,7 +44,7 @@ Module mWinState
 
             ' The default centres the form. Example: a 1920 px screen and a 600 px form give
             ' 28800/2 - 9000/2 = 9900, which is 660 px.
-            sinPos = GetSetting(sTitleA, "WinStates", sName & "_LEFT", CStr(((((Screen.PrimaryScreen.Bounds.Width * 15) / 2))) - (((((frm.Width * 15) / 2))))))
+            sinPos = GetSetting(sTitleA, "WinStates", sName & "_LEFT", CStr(Screen.PrimaryScreen.Bounds.Width * 15 / 2 - frm.Width * 15 / 2))
             ' Option Strict Off converts the stored string to Single. Text that is not a number
             ' throws, and the Catch leaves the remaining properties unchanged.
             If sinPos < 0 Then
@@ -57,7 +57,7 @@ Module mWinState
                 frm.Left = sinPos / 15
 
             End If
-            sinPos = GetSetting(sTitleA, "WinStates", sName & "_TOP", CStr(((((Screen.PrimaryScreen.Bounds.Height * 15) / 2))) - (((((frm.Height * 15) / 2))))))
+            sinPos = GetSetting(sTitleA, "WinStates", sName & "_TOP", CStr(Screen.PrimaryScreen.Bounds.Height * 15 / 2 - frm.Height * 15 / 2))
             If sinPos < 0 Then
                 frm.Top = 0
             ElseIf sinPos > Screen.PrimaryScreen.Bounds.Height * 15 - DEFAULT_min_height Then
