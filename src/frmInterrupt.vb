@@ -126,8 +126,7 @@ Friend Class frmInterrupt
     End Property
 
     Public Shared Function CreateInstance() As frmInterrupt
-        Dim theInstance As New frmInterrupt()
-        Return theInstance
+        Return New frmInterrupt()
     End Function
 
     Public Sub ReLoadForm(ByVal addEvents As Boolean)
